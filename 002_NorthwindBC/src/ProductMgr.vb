@@ -54,18 +54,22 @@ Public Class ProductMgr
             Select Case p.EditState
 #Region "Insert"
                 Case DataRowState.Added
+                    productAdapter.Insert(p.Name, p.SupplierID, p.CategoryID, p.QuantityPerUnit, p.UnitPrice, p.UnitsInStock, p.UnitsOnOrder, p.ReorderLevel, p.Discontinued)
 #End Region
 
 #Region "Update"
                 Case DataRowState.Modified
+                    productAdapter.Update(p.Name, p.SupplierID, p.CategoryID, p.QuantityPerUnit, p.UnitPrice, p.UnitsInStock, p.UnitsOnOrder, p.ReorderLevel, p.Discontinued, CInt(p.ProductID))
 #End Region
 
 #Region "Delete"
                 Case DataRowState.Deleted
+                    productAdapter.Delete(CInt(p.ProductID))
 #End Region
 
             End Select
         Next
+        products = GetProduct()
         Return products
     End Function
 End Class

@@ -14,6 +14,15 @@ Partial Friend NotInheritable Class Settings
             Return defaultInstance
         End Get
     End Property
+
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+     Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("Host=localhost;Database=northwind;Username=postgres;Password=postgres")>  _
+    Public ReadOnly Property NorthwindConnectionString() As String
+        Get
+            Return CType(Me("NorthwindConnectionString"), String)
+        End Get
+    End Property
 End Class
 
 Namespace My

@@ -1,0 +1,5 @@
+Namespace NorthwindClient
+    Public Class Form1
+
+    End Class
+End Namespace

@@ -14,7 +14,7 @@ Public Class MyApplicationTests
         Dim application = Activator.CreateInstance(app.GetType("My.MyApplication"), True)
         Dim handler = application.GetType().GetMethod("MyApplication_NetworkAvailabilityChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim form1 = app.GetType("My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing).Form1
-        Dim label As ToolStripStatusLabel = GetType(NorthwindClient.Form1).GetProperty("NetStausLabel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form1)
+        Dim label As ToolStripStatusLabel = GetType(NorthwindClient.Form1).GetProperty("NetStatusLabel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form1)
 
         For Each status In {"Disconnected", "Connected"}
             label.Image = Nothing

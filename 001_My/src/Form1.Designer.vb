@@ -5,13 +5,13 @@ Namespace NorthwindClient
 
         Private Sub InitializeComponent()
             Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
-            Me.NetStausLabel = New System.Windows.Forms.ToolStripStatusLabel()
-            Me.StatusStrip1.Items.Add(Me.NetStausLabel)
+            Me.NetStatusLabel = New System.Windows.Forms.ToolStripStatusLabel()
+            Me.StatusStrip1.Items.Add(Me.NetStatusLabel)
             Me.Controls.Add(Me.StatusStrip1)
             Me.Text = "Form1"
         End Sub
 
         Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
-        Friend WithEvents NetStausLabel As System.Windows.Forms.ToolStripStatusLabel
+        Friend WithEvents NetStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     End Class
 End Namespace

@@ -16,11 +16,11 @@ Namespace My
         ''' </summary>
         Private Sub UpdateNetworkStatus(ByVal connected As Boolean)
             If connected Then
-                Form1.NetStausLabel.Image = Resources.ConnectedImage.ToBitmap()
-                Form1.NetStausLabel.Text = "Connected"
+                Form1.NetStatusLabel.Image = Resources.ConnectedImage.ToBitmap()
+                Form1.NetStatusLabel.Text = "Connected"
             Else
-                Form1.NetStausLabel.Image = Resources.DisconnectedImage.ToBitmap()
-                Form1.NetStausLabel.Text = "Disconnected"
+                Form1.NetStatusLabel.Image = Resources.DisconnectedImage.ToBitmap()
+                Form1.NetStatusLabel.Text = "Disconnected"
             End If
         End Sub
 

@@ -56,13 +56,13 @@ Public Class Product
             m_EditState = DataRowState.Modified
         End Set
     End Property
-    Private m_UnitePrice As Decimal
+    Private m_UnitPrice As Decimal
     Public Property UnitPrice() As Decimal
         Get
-            Return m_UnitePrice
+            Return m_UnitPrice
         End Get
         Set(ByVal value As Decimal)
-            m_UnitePrice = value
+            m_UnitPrice = value
             m_EditState = DataRowState.Modified
         End Set
     End Property

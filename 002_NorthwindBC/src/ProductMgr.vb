@@ -47,7 +47,6 @@ Public Class ProductMgr
     End Function
     Public Shared Function Update(ByVal productList As List(Of Product)) As List(Of Product)
         Dim productAdapter As New NorthwindDataSetTableAdapters.ProductsTableAdapter
-        Dim products As List(Of Product)
         ' Products are routed by EditState. Unchanged ones, and any never touched by a tracked
         ' setter, match no case.
         For Each p As Product In productList
@@ -69,7 +68,6 @@ Public Class ProductMgr
 
             End Select
         Next
-        products = GetProduct()
-        Return products
+        Return GetProduct()
     End Function
 End Class
